@@ -1,0 +1,194 @@
+Option Explicit On
+Option Strict On
+
+Imports Microsoft.Win32
+Imports System.IO
+Imports W7MPCL
+
+Namespace AppHost
+Friend Module AppPathRegistry
+    ''' <summary>
+    ''' Lists, creates and deletes App Paths entries under HKLM. Entries created here point at .lnk
+    ''' files in the Cmds folder beside the executable.
+    ''' </summary>
+    Public Class AppPathManager
+        Dim appPathKey As RegistryKey
+
+        ''' <summary>
+        ''' Adds one row per App Paths subkey: the native view first, then the Wow6432Node view on
+        ''' x64. Columns are command, default value, origin, status and subkey name. A subkey that
+        ''' throws is skipped without notice.
+        ''' </summary>
+        Public Sub LoadAppPaths(ByVal targetListView As ListView, ByVal targetImageList As ImageList)
+            ' The same array is reused for every row, so each branch sets every slot before New
+            ' ListViewItem(s) is called.
+            Dim s(4) As String
+            Dim registryKey2 As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths")
+            Dim array As String() = registryKey2.GetSubKeyNames()
+            Dim lvi As ListViewItem
+            Dim moIcon1 As String
+            For Each itemA In array
+                Try
+                    ' The command is the text before the first dot, so "notepad.exe" gives
+                    ' "notepad". A name with no dot is kept whole.
+                    s(0) = itemA.Split("."c)(0)
+                    s(1) = Registry.LocalMachine. _
+                      OpenSubKey( _
+                        "SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths\" & itemA).GetValue("", "").ToString()
+                    ' This is a placeholder. The status is written through SubItems(3) once the
+                    ' item exists.
+                    s(3) = ""
+                    s(4) = itemA
+                    If s(1) <> "" Then
+                        ' A target containing this program's Cmds folder path, compared without
+                        ' case, counts as one of its own shortcuts. Any other target is a system
+                        ' entry.
+                        If InStr(s(1).ToLower, (Application.StartupPath & "\Cmds").ToLower) = 0 Then
+                            s(2) = "Системный"
+                            lvi = New ListViewItem(s)
+                            ' The default value may hold quotes or arguments, so the executable
+                            ' path is extracted before the existence check.
+                            moIcon1 = ParseFilePath.GetFileImagePathFromCommandLine(s(1))
+                            If Not moIcon1 = "" AndAlso (File.Exists(moIcon1)) Then
+                                lvi.SubItems(3).Text = "Да"
+                                Dim operatingSystemIcon = MyClsIcon.GetDefaultIcon(moIcon1, MyClsIcon.IconSize.SmallIcon16, "")
+                                If operatingSystemIcon IsNot Nothing Then
+                                    targetImageList.Images.Add(operatingSystemIcon)
+                                    ' The icon just added is last in the list, so its index is
+                                    ' Count - 1.
+                                    lvi.ImageIndex = targetImageList.Images.Count - 1
+                                End If
+                            Else
+                                lvi.SubItems(3).Text = "Удаляемый"
+                                lvi.ForeColor = Color.Red
+                            End If
+                        Else
+                            s(2) = "My Shortcut"
+                            lvi = New ListViewItem(s)
+                            Dim args As Shortcut.ShortcutArguments = Shortcut.GetShortcutArgs(s(1))
+                            ' Targets containing "html_" are not resolved through the shortcut.
+                            ' They are always shown as present with image 0, so the image list
+                            ' must already hold an image at index 0.
+                            If InStr(s(1).ToLower, "html_") = 0 Then
+                                ' A target that is either an existing file or an existing folder
+                                ' counts as present.
+                                If Not File.Exists(args.Path) AndAlso Not Directory.Exists(args.Path) Then
+                                    lvi.SubItems(3).Text = "Удаляемый"
+                                    lvi.ForeColor = Color.Red
+                                Else
+
+                                    lvi.SubItems(3).Text = "Да"
+                                    Dim shortcutIcon As System.Drawing.Icon = args.LargeIcon
+                                    If shortcutIcon IsNot Nothing Then
+                                        targetImageList.Images.Add(shortcutIcon)
+                                        lvi.ImageIndex = targetImageList.Images.Count - 1
+                                    End If
+
+                                End If
+                            Else
+                                lvi.SubItems(3).Text = "Да"
+                                lvi.ImageIndex = 0
+                            End If
+                        End If
+                    Else
+                        ' An empty default value leaves the origin blank and marks the row for
+                        ' removal.
+                        s(2) = ""
+                        lvi = New ListViewItem(s)
+                        lvi.SubItems(3).Text = "Удаляемый"
+                        lvi.ForeColor = Color.Red
+                    End If
+                    ' The tag names the registry view the row came from, and DeleteAppPath expects
+                    ' it as platform. Native rows get "x86" and Wow6432Node rows get "x64".
+                    lvi.Tag = "x86"
+                    targetListView.Items.Add(lvi)
+                Catch
+                End Try
+
+            Next itemA
+            ' Wow6432Node rows never get the own-shortcut check, so their origin is always
+            ' "Compatible x86".
+            If W7MPCL.Detect_x86orx64.Detect_x86x64 = "x64" Then
+                registryKey2 = Registry.LocalMachine.OpenSubKey("SOFTWARE\Wow6432Node\Microsoft\Windows\CurrentVersion\App Paths")
+                array = registryKey2.GetSubKeyNames()
+                For Each itemA In array
+                    Try
+                        s(0) = itemA.Split("."c)(0)
+                        s(1) = Registry.LocalMachine. _
+                          OpenSubKey( _
+                            "SOFTWARE\Wow6432Node\Microsoft\Windows\CurrentVersion\App Paths\" & itemA).GetValue("", "").ToString()
+                        s(3) = ""
+                        s(4) = itemA
+
+                        If s(1) <> "" Then
+                            s(2) = "Compatible x86"
+                            lvi = New ListViewItem(s)
+                            moIcon1 = ParseFilePath.GetFileImagePathFromCommandLine(s(1))
+                            If Not moIcon1 = "" AndAlso (File.Exists(moIcon1)) Then
+                                lvi.SubItems(3).Text = "Да"
+                                Dim operatingSystemIcon = MyClsIcon.GetDefaultIcon(moIcon1, MyClsIcon.IconSize.SmallIcon16, "")
+                                If operatingSystemIcon IsNot Nothing Then
+                                    targetImageList.Images.Add(operatingSystemIcon)
+                                    lvi.ImageIndex = targetImageList.Images.Count - 1
+                                End If
+                            Else
+                                lvi.SubItems(3).Text = "Удаляемый"
+                                lvi.ForeColor = Color.Red
+                            End If
+                        Else
+                            s(2) = ""
+                            lvi = New ListViewItem(s)
+                            lvi.SubItems(3).Text = "Удаляемый"
+                            lvi.ForeColor = Color.Red
+                        End If
+                        lvi.Tag = "x64"
+                        targetListView.Items.Add(lvi)
+                    Catch
+                    End Try
+
+                Next itemA
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' "x86" deletes from the native key and any other value deletes from Wow6432Node. Every
+        ''' failure is swallowed.
+        ''' </summary>
+        Public Sub DeleteAppPath(ByVal platform As String, ByVal keyName As String)
+            Try
+                If platform = "x86" Then
+                    Dim registryKey As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths", True)
+                    registryKey.DeleteSubKeyTree(keyName)
+                Else
+                    Dim registryKey As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Wow6432Node\Microsoft\Windows\CurrentVersion\App Paths", True)
+
+                    registryKey.DeleteSubKey(keyName)
+                End If
+            Catch
+            End Try
+        End Sub
+
+        Public Sub DeleteShortcut(ByVal shortcutName As String)
+            Try
+                File.Delete(Application.StartupPath & "\Cmds\" & shortcutName & ".lnk")
+            Catch
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' Opens the key if it already exists, so a repeated commandName replaces its values. The
+        ''' default value is the shortcut file and "path" is the Cmds folder. A failure, such as
+        ''' lacking write access to HKLM, is ignored.
+        ''' </summary>
+        Public Sub CreateAppPath(ByVal commandName As String, ByVal shortcutName As String)
+            Try
+                appPathKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths", True).CreateSubKey(commandName & ".exe")
+                appPathKey.SetValue("", Application.StartupPath & "\Cmds\" & shortcutName & ".lnk")
+                appPathKey.SetValue("path", Application.StartupPath & "\Cmds")
+            Catch
+            End Try
+        End Sub
+    End Class
+
+End Module
+End Namespace
