@@ -19,7 +19,7 @@ Public Class frmAdd
     Private Sub btnXSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnXSave.Click
         Dim objWindowMode As ProcessWindowStyle
         If Me.gfunc_ValidForm = False Then
-            MessageBox.Show("Please re-input string!", AppServices.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("Please re-input string!", My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
         ' Any exception while writing the shortcut or registering the name is dropped, and the
