@@ -114,7 +114,7 @@ Public Class frmMain
                 ElseIf IO.File.Exists(targetPath) Then
 
                     If targetArgs <> "" Then
-                        Shell(retArg.Path & " / " & targetArgs, AppWinStyle.NormalFocus)
+                        Shell(retArg.Path & " " & targetArgs, AppWinStyle.NormalFocus)
                     Else
                         Shell(retArg.Path, AppWinStyle.NormalFocus)
                     End If
@@ -141,7 +141,7 @@ Public Class frmMain
                 ' This must run before DeleteMoveToNext, because SelectedItems(0) is the row being
                 ' deleted and will no longer be selected afterwards.
                 If Me.livAppPath.SelectedItems(0).SubItems(2).Text = "My Shortcut" Then
-                    Command.DeleteShortcut(Me.livAppPath.SelectedItems(0).Text)
+                    Command.DeleteShortcut(IO.Path.GetFileNameWithoutExtension(Me.livAppPath.SelectedItems(0).SubItems(1).Text))
                 End If
                 ListViewMoveToNext.DeleteMoveToNext(livAppPath)
             End If
