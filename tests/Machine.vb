@@ -12,10 +12,11 @@ Imports RunShortcutCreator
 Module Machine
     Public Const AppPaths As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths"
     Public Const Wow6432AppPaths As String = "SOFTWARE\Wow6432Node\Microsoft\Windows\CurrentVersion\App Paths"
-    Public ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "run-shortcut-tests-" & Process.GetCurrentProcess().Id)
+    Public ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "run-shortcut-tests")
     Public ReadOnly Cmds As String = Path.Combine(Application.StartupPath, "Cmds")
 
     Sub New()
+        If Directory.Exists(Work) Then Directory.Delete(Work, True)
         Directory.CreateDirectory(Work)
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Work, "registry"))
     End Sub
@@ -60,6 +61,8 @@ Module Machine
     ''' </summary>
     Function OpenMainWindow() As frmMain
         Dim form As New frmMain()
+        ' The list gets its window handle, so that selecting a row raises SelectedIndexChanged.
+        Dim handle As IntPtr = form.livAppPath.Handle
         W7MPCL.DotNetBarColorSchemeType.SetDotNetBarColorSchemeStyle(New DevComponents.DotNetBar.StyleManager)
         GetType(frmMain).GetMethod("adjustSizeToScreenScaleSize", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, Nothing)
         form.HelpBalloon.SetBalloonCaption(form.picHelp, HelpCaption)

@@ -85,4 +85,103 @@ Public Class MainWindowTests
         Assert.False(Directory.Exists(Cmds) AndAlso Directory.GetFiles(Cmds).Any())
         Assert.Empty(Microsoft.Win32.Registry.LocalMachine.OpenSubKey(AppPaths).GetSubKeyNames())
     End Sub
+
+    <Fact>
+    Public Sub ExecuteRunsAnOwnShortcutsFileWithItsParameters()
+        Machine.Reset()
+        Dim form As frmMain = OpenMainWindow()
+        Dim copied As String = WorkFile("copied.txt")
+        AddShortcut(form, "copy", "file", "/bin/cp", WorkFile("source.txt", "source") & " " & copied)
+        SelectRow(form, "copy")
+        Assert.True(form.btnXExecute.Enabled)
+        Raise(form.btnXExecute, "OnClick")
+        Assert.True(Eventually(Function() File.Exists(copied)))
+    End Sub
+
+    <Fact>
+    Public Sub ExecuteOpensAFolderInExplorerRunsASystemCommandAndNeedsAPath()
+        Machine.Reset()
+        AddEntry(AppPaths, "cpy.exe", "/bin/cp " & WorkFile("a.txt", "a") & " " & WorkFile("b.txt"))
+        AddEntry(AppPaths, "blank.exe", "")
+        Dim form As frmMain = OpenMainWindow()
+        Dim folder As String = Directory.CreateDirectory(Path.Combine(Work, "files", "folder")).FullName
+        AddShortcut(form, "docs", "folder", folder)
+
+        ' The explorer stand-in lists the folder, which moves its last access time.
+        Directory.SetLastAccessTime(folder, Date.Now.AddDays(-2))
+        SelectRow(form, "docs")
+        Raise(form.livAppPath, "OnDoubleClick")
+        Assert.True(Eventually(Function() Directory.GetLastAccessTime(folder) > Date.Now.AddDays(-1)))
+
+        SelectRow(form, "cpy")
+        Raise(form.btnXExecute, "OnClick")
+        Assert.True(Eventually(Function() File.Exists(WorkFile("b.txt"))))
+
+        SelectRow(form, "blank")
+        Assert.False(form.btnXExecute.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRemovesTheKeyTheShortcutAndTheRowThenSelectsTheNext()
+        Machine.Reset()
+        Dim form As frmMain = OpenMainWindow()
+        AddShortcut(form, "site", "url", "http://localhost/")
+        AddShortcut(form, "tool.v2", "file", "/bin/cp")
+        For Each command As String In {"site", "tool"}
+            SelectRow(form, command)
+            WhenDialogShows(Sub(question) question.DialogResult = DialogResult.Yes)
+            Raise(form.btnXDelete, "OnClick")
+            Assert.True(form.livAppPath.Items.Count = 0 OrElse form.livAppPath.Items(0).Selected)
+        Next
+
+        Assert.False(HasEntry(AppPaths, "site.exe") OrElse HasEntry(AppPaths, "tool.v2.exe"))
+        Assert.Empty(Directory.GetFiles(Cmds))
+        Assert.Empty(form.livAppPath.Items)
+    End Sub
+
+    <Fact>
+    Public Sub DeleteTakesTheKeyFromTheRowsViewAndNoKeepsEverything()
+        Machine.Reset()
+        AddEntry(AppPaths, "old.exe", "/bin/cp")
+        AddEntry(Wow6432AppPaths, "old.exe", "/bin/cp")
+        Dim form As frmMain = OpenMainWindow()
+        form.livAppPath.Items(1).Selected = True
+        WhenDialogShows(Sub(question) question.DialogResult = DialogResult.No)
+        Raise(form.btnXDelete, "OnClick")
+        Assert.Equal(2, form.livAppPath.Items.Count)
+        Assert.True(HasEntry(Wow6432AppPaths, "old.exe"))
+
+        WhenDialogShows(Sub(question) question.DialogResult = DialogResult.Yes)
+        Raise(form.btnXDelete, "OnClick")
+        Assert.False(HasEntry(Wow6432AppPaths, "old.exe"))
+        Assert.True(HasEntry(AppPaths, "old.exe"))
+        Assert.Equal("x86", form.livAppPath.Items.Cast(Of ListViewItem)().Single().Tag)
+    End Sub
+
+    <Fact>
+    Public Sub AColumnClickSortsByThatColumnAndASecondReversesIt()
+        Machine.Reset()
+        AddEntry(AppPaths, "b.exe", "/bin/b")
+        AddEntry(AppPaths, "a.exe", "/bin/c")
+        AddEntry(AppPaths, "c.exe", "/bin/a")
+        Dim form As frmMain = OpenMainWindow()
+        Dim commands As Func(Of String) = Function() String.Join(",", form.livAppPath.Items.Cast(Of ListViewItem)().Select(Function(item) item.Text))
+        Raise(form.livAppPath, "OnColumnClick", New ColumnClickEventArgs(0))
+        Assert.Equal("a,b,c", commands())
+        Raise(form.livAppPath, "OnColumnClick", New ColumnClickEventArgs(0))
+        Assert.Equal("c,b,a", commands())
+        Raise(form.livAppPath, "OnColumnClick", New ColumnClickEventArgs(1))
+        Assert.Equal("c,b,a", commands())
+    End Sub
+
+    <Fact>
+    Public Sub ThePointerRestingOnTheHelpPictureShowsItsCaptionAndText()
+        Machine.Reset()
+        Dim form As frmMain = OpenMainWindow()
+        Raise(form.picHelp, "OnMouseHover")
+        Dim balloon As Form = Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Text = HelpCaption)
+        Assert.Equal(HelpText, balloon.Controls(0).Text)
+        Raise(form.picHelp, "OnMouseLeave")
+        Assert.DoesNotContain(balloon, Application.OpenForms.Cast(Of Form)())
+    End Sub
 End Class
