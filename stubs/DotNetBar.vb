@@ -161,11 +161,6 @@ Namespace DevComponents.DotNetBar
             If balloon IsNot Nothing Then balloon.Close()
             balloon = Nothing
         End Sub
-
-        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-            If disposing Then HideBalloon(Me, EventArgs.Empty)
-            MyBase.Dispose(disposing)
-        End Sub
     End Class
 
 End Namespace
