@@ -33,7 +33,7 @@ Module Machine
         Directory.CreateDirectory(Path.Combine(Work, "files"))
     End Sub
 
-    ''' <summary>A path in the work folder; the file holds its own name when text is given.</summary>
+    ''' <summary>A path in the work folder, written with text when text is given.</summary>
     Function WorkFile(ByVal name As String, Optional ByVal text As String = Nothing) As String
         Dim file As String = Path.Combine(Work, "files", name)
         If text IsNot Nothing Then IO.File.WriteAllText(file, text)
