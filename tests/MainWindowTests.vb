@@ -53,14 +53,15 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub AddRefusesAnEmptyNameOrAnEmptyTargetForTheChosenKind()
+    Public Sub AddRefusesAnEmptyNameOrTargetAndReportsAShortcutItCannotWrite()
         Machine.Reset()
         Dim form As frmMain = OpenMainWindow()
         Dim refusals As New List(Of String)
         WhenDialogShows(
             Sub(dialog)
                 Dim add As frmAdd = CType(dialog, frmAdd)
-                ' An empty name; then an empty file; then an empty folder beside a filled file box.
+                ' An empty name; then an empty file; then an empty folder beside a filled file box;
+                ' then a name whose shortcut file can't be written, as its folder "a" doesn't exist.
                 For Each fill As Action In {Sub() add.txtFile.Text = "/bin/cp",
                                             Sub()
                                                 add.txtCommand.Text = "x"
@@ -69,6 +70,10 @@ Public Class MainWindowTests
                                             Sub()
                                                 add.txtFile.Text = "/bin/cp"
                                                 add.RBFolder.Checked = True
+                                            End Sub,
+                                            Sub()
+                                                add.txtCommand.Text = "a/b"
+                                                add.RBFile.Checked = True
                                             End Sub}
                     fill()
                     WhenDialogShows(Sub(message)
@@ -81,8 +86,8 @@ Public Class MainWindowTests
             End Sub)
         Raise(form.btnXAdd, "OnClick")
 
-        Assert.Equal(3, refusals.Count)
-        Assert.False(Directory.Exists(Cmds) AndAlso Directory.GetFiles(Cmds).Any())
+        Assert.Equal(4, refusals.Count)
+        Assert.False(Directory.Exists(Cmds) AndAlso Directory.GetFileSystemEntries(Cmds).Any())
         Assert.Empty(Microsoft.Win32.Registry.LocalMachine.OpenSubKey(AppPaths).GetSubKeyNames())
     End Sub
 

@@ -22,8 +22,8 @@ Public Class frmAdd
             MessageBox.Show("Please re-input string!", My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
-        ' Any exception while writing the shortcut or registering the name is dropped, and the
-        ' main list still refreshes and the dialog closes.
+        ' An exception while writing the shortcut or registering the name is shown, and the dialog
+        ' stays open.
         Try
             '************************************************************************************************************
             'Save new shortcut 
@@ -58,6 +58,8 @@ Public Class frmAdd
                 Me.obj_ini.CreateAppPath(Me.txtCommand.Text, "html_" & Me.txtCommand.Text)
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
         End Try
         '************************************************************************************************************
         objCreatCommand.GetCommand()
