@@ -178,14 +178,18 @@ Friend Module AppPathRegistry
         ''' <summary>
         ''' Opens the key if it already exists, so a repeated commandName replaces its values. The
         ''' default value is the shortcut file and "path" is the Cmds folder. A failure, such as
-        ''' lacking write access to HKLM, is ignored.
+        ''' lacking write access to HKLM, is passed on to the caller.
         ''' </summary>
         Public Sub CreateAppPath(ByVal commandName As String, ByVal shortcutName As String)
+            Dim appPathsKey As RegistryKey = Nothing
             Try
-                appPathKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths", True).CreateSubKey(commandName & ".exe")
+                appPathsKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths", True)
+                appPathKey = appPathsKey.CreateSubKey(commandName & ".exe")
                 appPathKey.SetValue("", Application.StartupPath & "\Cmds\" & shortcutName & ".lnk")
                 appPathKey.SetValue("path", Application.StartupPath & "\Cmds")
-            Catch
+            Finally
+                If appPathKey IsNot Nothing Then appPathKey.Close()
+                If appPathsKey IsNot Nothing Then appPathsKey.Close()
             End Try
         End Sub
     End Class
