@@ -25,6 +25,7 @@ Friend Module AppPathRegistry
             Dim s(4) As String
             Dim registryKey2 As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths")
             Dim array As String() = registryKey2.GetSubKeyNames()
+            registryKey2.Close()
             Dim lvi As ListViewItem
             Dim moIcon1 As String
             For Each itemA In array
@@ -32,9 +33,11 @@ Friend Module AppPathRegistry
                     ' The command is the text before the first dot, so "notepad.exe" gives
                     ' "notepad". A name with no dot is kept whole.
                     s(0) = itemA.Split("."c)(0)
-                    s(1) = Registry.LocalMachine. _
+                    Using entryKey As RegistryKey = Registry.LocalMachine. _
                       OpenSubKey( _
-                        "SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths\" & itemA).GetValue("", "").ToString()
+                        "SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths\" & itemA)
+                        s(1) = entryKey.GetValue("", "").ToString()
+                    End Using
                     ' This is a placeholder. The status is written through SubItems(3) once the
                     ' item exists.
                     s(3) = ""
@@ -111,12 +114,15 @@ Friend Module AppPathRegistry
             If W7MPCL.Detect_x86orx64.Detect_x86x64 = "x64" Then
                 registryKey2 = Registry.LocalMachine.OpenSubKey("SOFTWARE\Wow6432Node\Microsoft\Windows\CurrentVersion\App Paths")
                 array = registryKey2.GetSubKeyNames()
+                registryKey2.Close()
                 For Each itemA In array
                     Try
                         s(0) = itemA.Split("."c)(0)
-                        s(1) = Registry.LocalMachine. _
+                        Using entryKey As RegistryKey = Registry.LocalMachine. _
                           OpenSubKey( _
-                            "SOFTWARE\Wow6432Node\Microsoft\Windows\CurrentVersion\App Paths\" & itemA).GetValue("", "").ToString()
+                            "SOFTWARE\Wow6432Node\Microsoft\Windows\CurrentVersion\App Paths\" & itemA)
+                            s(1) = entryKey.GetValue("", "").ToString()
+                        End Using
                         s(3) = ""
                         s(4) = itemA
 
@@ -162,7 +168,7 @@ Friend Module AppPathRegistry
                 Else
                     Dim registryKey As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Wow6432Node\Microsoft\Windows\CurrentVersion\App Paths", True)
 
-                    registryKey.DeleteSubKey(keyName)
+                    registryKey.DeleteSubKeyTree(keyName)
                 End If
             Catch
             End Try
