@@ -32,6 +32,8 @@ Public Class ComponentResourceLoader
         While resEnum.MoveNext
           r.Add(resEnum.Key, resEnum.Value)
         End While
+        ' Closing the set closes its stream; the values are read through rm below.
+        rs.Close()
         If r.Count = 0 Then Exit Sub
         Dim fields As FieldInfo()
         ' Fields come from the type and each base type up to, but not including, Component, so
