@@ -50,13 +50,15 @@ Module Module_RunCommand
                             Dim RegInfo As String = ""
                             Dim filePath As String
 
-                            reg2 = Reg.OpenSubKey(RegKeyName)
+                            ' WriteCommand keeps the command line in the entry's "command" subkey.
+                            reg2 = Reg.OpenSubKey(RegKeyName & "\command")
 
                             If reg2 IsNot Nothing Then
                                 ' This stays empty when the subkey cannot be opened or has no
                                 ' default value. Such entries fall to the last branch and are
                                 ' marked broken.
                                 RegInfo = reg2.GetValue("", "").ToString
+                                reg2.Close()
                             End If
 
                             If RegInfo <> "" Then
@@ -120,6 +122,7 @@ Module Module_RunCommand
                     ' Lets the UI repaint between entries while a long list loads.
                     Application.DoEvents()
                 Next
+                Reg.Close()
             End If
         End Sub
 
@@ -130,6 +133,7 @@ Module Module_RunCommand
                 Dim Reg As RegistryKey = Registry.ClassesRoot.OpenSubKey("http\shell\open\command")
                 If Reg IsNot Nothing Then
                     Dim filePath As String = Environment.ExpandEnvironmentVariables(Reg.GetValue("", "").ToString())
+                    Reg.Close()
                     If filePath <> "" Then
                         Return MyClsIcon.ExtractSpecifiedSizeImageByDPI(MyClsIcon.SplitPathIndex(filePath)(0), CInt(MyClsIcon.SplitPathIndex(filePath)(1)), 16)
                     End If
@@ -144,7 +148,7 @@ Module Module_RunCommand
             Reg = Registry.LocalMachine.OpenSubKey(regKey, True)
             If Reg IsNot Nothing Then
                 ' Passing False means a missing key raises no error.
-                Reg.DeleteSubKey(KeyName, False)
+                Reg.DeleteSubKeyTree(KeyName, False)
             End If
         End Sub
 
@@ -179,7 +183,9 @@ Module Module_RunCommand
                 If Reg2 IsNot Nothing Then
                     Reg2.SetValue("", cmdPath & "\" & FileName & ".cmd")
                     Reg2.SetValue("Icon", cmdPath)
+                    Reg2.Close()
                 End If
+                Reg.Close()
             End If
         End Sub
 
