@@ -187,15 +187,15 @@ Friend Module AppPathRegistry
         ''' lacking write access to HKLM, is passed on to the caller.
         ''' </summary>
         Public Sub CreateAppPath(ByVal commandName As String, ByVal shortcutName As String)
-            Dim appPathsKey As RegistryKey = Nothing
+            Dim registryKey As RegistryKey = Nothing
             Try
-                appPathsKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths", True)
-                appPathKey = appPathsKey.CreateSubKey(commandName & ".exe")
+                registryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths", True)
+                appPathKey = registryKey.CreateSubKey(commandName & ".exe")
                 appPathKey.SetValue("", Application.StartupPath & "\Cmds\" & shortcutName & ".lnk")
                 appPathKey.SetValue("path", Application.StartupPath & "\Cmds")
             Finally
                 If appPathKey IsNot Nothing Then appPathKey.Close()
-                If appPathsKey IsNot Nothing Then appPathsKey.Close()
+                If registryKey IsNot Nothing Then registryKey.Close()
             End Try
         End Sub
     End Class
