@@ -20,7 +20,7 @@ Namespace My
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)> _
         Private Shared Sub AutoSaveSettings(ByVal sender As Global.System.Object, ByVal e As Global.System.EventArgs)
             If My.Application.SaveMySettingsOnExit Then
-                Global.AppHost.SettingsAccessor.Settings.Save()
+                My.Settings.Save()
             End If
         End Sub
 #End If
@@ -43,20 +43,6 @@ Namespace My
             End Get
         End Property
     End Class
-End Namespace
-
-Namespace AppHost
-    <Global.Microsoft.VisualBasic.HideModuleNameAttribute(), _
-     Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
-    Friend Module SettingsAccessor
-
-        <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")> _
-        Friend ReadOnly Property Settings() As Global.My.MySettings
-            Get
-                Return Global.My.MySettings.Default
-            End Get
-        End Property
-    End Module
 End Namespace
 
 Namespace My
