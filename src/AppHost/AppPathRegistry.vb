@@ -23,25 +23,25 @@ Friend Module AppPathRegistry
             ' The same array is reused for every row, so each branch sets every slot before New
             ' ListViewItem(s) is called.
             Dim s(4) As String
-            Dim registryKey2 As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths")
-            Dim array As String() = registryKey2.GetSubKeyNames()
-            registryKey2.Close()
+            Dim registryKey As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths")
+            Dim subKeyNames As String() = registryKey.GetSubKeyNames()
+            registryKey.Close()
             Dim lvi As ListViewItem
-            Dim moIcon1 As String
-            For Each itemA In array
+            Dim imagePath As String
+            For Each subKeyName In subKeyNames
                 Try
                     ' The command is the text before the first dot, so "notepad.exe" gives
                     ' "notepad". A name with no dot is kept whole.
-                    s(0) = itemA.Split("."c)(0)
+                    s(0) = subKeyName.Split("."c)(0)
                     Using entryKey As RegistryKey = Registry.LocalMachine. _
                       OpenSubKey( _
-                        "SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths\" & itemA)
+                        "SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths\" & subKeyName)
                         s(1) = entryKey.GetValue("", "").ToString()
                     End Using
                     ' This is a placeholder. The status is written through SubItems(3) once the
                     ' item exists.
                     s(3) = ""
-                    s(4) = itemA
+                    s(4) = subKeyName
                     If s(1) <> "" Then
                         ' A target containing this program's Cmds folder path, compared without
                         ' case, counts as one of its own shortcuts. Any other target is a system
@@ -51,10 +51,10 @@ Friend Module AppPathRegistry
                             lvi = New ListViewItem(s)
                             ' The default value may hold quotes or arguments, so the executable
                             ' path is extracted before the existence check.
-                            moIcon1 = ParseFilePath.GetFileImagePathFromCommandLine(s(1))
-                            If Not moIcon1 = "" AndAlso (File.Exists(moIcon1)) Then
+                            imagePath = ParseFilePath.GetFileImagePathFromCommandLine(s(1))
+                            If Not imagePath = "" AndAlso File.Exists(imagePath) Then
                                 lvi.SubItems(3).Text = "Да"
-                                Dim operatingSystemIcon = MyClsIcon.GetDefaultIcon(moIcon1, MyClsIcon.IconSize.SmallIcon16, "")
+                                Dim operatingSystemIcon = MyClsIcon.GetDefaultIcon(imagePath, MyClsIcon.IconSize.SmallIcon16, "")
                                 If operatingSystemIcon IsNot Nothing Then
                                     targetImageList.Images.Add(operatingSystemIcon)
                                     ' The icon just added is last in the list, so its index is
@@ -108,31 +108,31 @@ Friend Module AppPathRegistry
                 Catch
                 End Try
 
-            Next itemA
+            Next subKeyName
             ' Wow6432Node rows never get the own-shortcut check, so their origin is always
             ' "Compatible x86".
             If W7MPCL.Detect_x86orx64.Detect_x86x64 = "x64" Then
-                registryKey2 = Registry.LocalMachine.OpenSubKey("SOFTWARE\Wow6432Node\Microsoft\Windows\CurrentVersion\App Paths")
-                array = registryKey2.GetSubKeyNames()
-                registryKey2.Close()
-                For Each itemA In array
+                registryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Wow6432Node\Microsoft\Windows\CurrentVersion\App Paths")
+                subKeyNames = registryKey.GetSubKeyNames()
+                registryKey.Close()
+                For Each subKeyName In subKeyNames
                     Try
-                        s(0) = itemA.Split("."c)(0)
+                        s(0) = subKeyName.Split("."c)(0)
                         Using entryKey As RegistryKey = Registry.LocalMachine. _
                           OpenSubKey( _
-                            "SOFTWARE\Wow6432Node\Microsoft\Windows\CurrentVersion\App Paths\" & itemA)
+                            "SOFTWARE\Wow6432Node\Microsoft\Windows\CurrentVersion\App Paths\" & subKeyName)
                             s(1) = entryKey.GetValue("", "").ToString()
                         End Using
                         s(3) = ""
-                        s(4) = itemA
+                        s(4) = subKeyName
 
                         If s(1) <> "" Then
                             s(2) = "Compatible x86"
                             lvi = New ListViewItem(s)
-                            moIcon1 = ParseFilePath.GetFileImagePathFromCommandLine(s(1))
-                            If Not moIcon1 = "" AndAlso (File.Exists(moIcon1)) Then
+                            imagePath = ParseFilePath.GetFileImagePathFromCommandLine(s(1))
+                            If Not imagePath = "" AndAlso File.Exists(imagePath) Then
                                 lvi.SubItems(3).Text = "Да"
-                                Dim operatingSystemIcon = MyClsIcon.GetDefaultIcon(moIcon1, MyClsIcon.IconSize.SmallIcon16, "")
+                                Dim operatingSystemIcon = MyClsIcon.GetDefaultIcon(imagePath, MyClsIcon.IconSize.SmallIcon16, "")
                                 If operatingSystemIcon IsNot Nothing Then
                                     targetImageList.Images.Add(operatingSystemIcon)
                                     lvi.ImageIndex = targetImageList.Images.Count - 1
@@ -152,7 +152,7 @@ Friend Module AppPathRegistry
                     Catch
                     End Try
 
-                Next itemA
+                Next subKeyName
             End If
         End Sub
 
