@@ -6,7 +6,7 @@ Namespace RunShortcutCreator
 ''' Dialog that writes one .lnk into Cmds and registers its name.
 ''' </summary>
 Public Class frmAdd
-    Private obj_ini As New AppPathRegistry.AppPathManager
+    Private appPathManager As New AppPathRegistry.AppPathManager
     Public Shared objCreatCommand As frmMain
 
     Public Sub New()
@@ -46,16 +46,16 @@ Public Class frmAdd
                 Shortcut.CreateShortcut(Application.StartupPath & "\Cmds\" & Me.txtCommand.Text & ".lnk", Me.txtFile.Text, Me.txtParameter.Text, "", 0, "", "", Keys.None, objWindowMode, False)
                 ' For file and folder targets the registered entry uses the bare name, matching
                 ' the .lnk base.
-                Me.obj_ini.CreateAppPath(Me.txtCommand.Text, Me.txtCommand.Text)
+                Me.appPathManager.CreateAppPath(Me.txtCommand.Text, Me.txtCommand.Text)
             ElseIf Me.RBFolder.Checked = True Then
                 Shortcut.CreateShortcut(Application.StartupPath & "\Cmds\" & Me.txtCommand.Text & ".lnk", Me.txtFolder.Text, Me.txtParameter.Text, "", 0, "", "", Keys.None, objWindowMode, False)
-                Me.obj_ini.CreateAppPath(Me.txtCommand.Text, Me.txtCommand.Text)
+                Me.appPathManager.CreateAppPath(Me.txtCommand.Text, Me.txtCommand.Text)
             Else
                 ' URL shortcuts are saved as html_<name>.lnk, so a URL and a file or folder
                 ' shortcut with the same name write different files.
                 Shortcut.CreateShortcut(Application.StartupPath & "\Cmds\html_" & Me.txtCommand.Text & ".lnk", Me.txtURL.Text, Me.txtParameter.Text, "", 0, "", "", Keys.None, objWindowMode, False)
                 ' The registered name points at the html_-prefixed file base, not the bare name.
-                Me.obj_ini.CreateAppPath(Me.txtCommand.Text, "html_" & Me.txtCommand.Text)
+                Me.appPathManager.CreateAppPath(Me.txtCommand.Text, "html_" & Me.txtCommand.Text)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)

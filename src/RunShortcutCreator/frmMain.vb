@@ -6,7 +6,7 @@ Namespace RunShortcutCreator
 Public Class frmMain
 
 
-    Dim Command As New AppPathRegistry.AppPathManager
+    Dim appPathManager As New AppPathRegistry.AppPathManager
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The form stays hidden until the version, single-instance and registration checks pass,
@@ -86,7 +86,7 @@ Public Class frmMain
         livAppPath.Items.Clear()
 
         ' The list is cleared first so a reload does not duplicate rows.
-        Command.LoadAppPaths(Me.livAppPath, Me.IconList)
+        appPathManager.LoadAppPaths(Me.livAppPath, Me.IconList)
 
     End Sub
 
@@ -137,11 +137,11 @@ Public Class frmMain
             If MessageBox.Show("Вы уверены удалить запись " & Me.livAppPath.SelectedItems(0).Text & " ?", My.Application.Info.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                 ' The Tag and the zero-width fifth column carry the values DeleteAppPath needs but
                 ' the user never sees.
-                Command.DeleteAppPath(livAppPath.SelectedItems(0).Tag.ToString(), livAppPath.SelectedItems(0).SubItems(4).Text)
+                appPathManager.DeleteAppPath(livAppPath.SelectedItems(0).Tag.ToString(), livAppPath.SelectedItems(0).SubItems(4).Text)
                 ' This must run before DeleteMoveToNext, because SelectedItems(0) is the row being
                 ' deleted and will no longer be selected afterwards.
                 If Me.livAppPath.SelectedItems(0).SubItems(2).Text = "My Shortcut" Then
-                    Command.DeleteShortcut(IO.Path.GetFileNameWithoutExtension(Me.livAppPath.SelectedItems(0).SubItems(1).Text))
+                    appPathManager.DeleteShortcut(IO.Path.GetFileNameWithoutExtension(Me.livAppPath.SelectedItems(0).SubItems(1).Text))
                 End If
                 ListViewMoveToNext.DeleteMoveToNext(livAppPath)
             End If
