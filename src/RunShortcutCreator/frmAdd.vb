@@ -92,19 +92,18 @@ Public Class frmAdd
     End Sub
     Private Function gfunc_ValidForm() As Boolean
         If Me.txtCommand.Text = "" Then
-            ' Return Nothing in a Boolean function yields False, so an empty name, or an empty
-            ' target for the selected kind, fails validation.
-            Return Nothing
+            ' An empty name, or an empty target for the selected kind, fails validation.
+            Return False
         End If
         ' Only the selected kind's box is checked, so stale text in the disabled boxes is ignored.
         If Me.RBFile.Checked = True AndAlso Me.txtFile.Text = "" Then
-            Return Nothing
+            Return False
         End If
         If Me.RBFolder.Checked = True AndAlso Me.txtFolder.Text = "" Then
-            Return Nothing
+            Return False
         End If
         If Me.RBURL.Checked = True AndAlso Me.txtURL.Text = "" Then
-            Return Nothing
+            Return False
         End If
         Return True
     End Function
