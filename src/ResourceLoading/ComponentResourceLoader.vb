@@ -21,8 +21,7 @@ Public Class ComponentResourceLoader
         Dim cinfo As CultureInfo = Thread.CurrentThread.CurrentCulture
         ' The culture file comes first, for example "AppHost.Form1.ru-RU.resources", then the
         ' neutral one. If neither exists, nothing changes.
-        Dim s2 As String = t.FullName & "." & cinfo.Name & ".resources"
-        Dim s As Stream = t.Assembly.GetManifestResourceStream(s2)
+        Dim s As Stream = t.Assembly.GetManifestResourceStream(t.FullName & "." & cinfo.Name & ".resources")
         If s Is Nothing Then s = t.Assembly.GetManifestResourceStream(t.FullName & ".resources")
         If s Is Nothing Then Exit Sub
         Dim rs As New ResourceSet(s)
